@@ -75,12 +75,12 @@ Public Class frmTetris
         ' quindi calcola la velocità in base all'intervello di tempo per
         ' ciascun livello, riattiva il controllo Timer, che aggiorna il
         ' giocatore in base alla velocità di discesa delle figure.
-        If partita.Livello <= 15 Then
+        If partita.Livello < 15 Then
             ' The timer period shrinks by 100 ms per level. For example, level 1 gives 1400 ms and
             ' level 5 gives 1000 ms.
             tmrTetris.Interval = 1500 - 100 * partita.Livello
         Else
-            ' Above level 15 the period stays fixed at 100 ms.
+            ' From level 15 on the period stays fixed at 100 ms.
             tmrTetris.Interval = 100
         End If
 
