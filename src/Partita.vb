@@ -69,10 +69,12 @@ Public Class partita
     End Property
 
     ''' <summary>
-    ''' Pausa toggles in any state; every other key is ignored while paused.
+    ''' Pausa toggles in any state; every other key is ignored while paused. After game over
+    ''' every key is ignored.
     ''' </summary>
     Public Sub Tasto(ByVal t As TipoDiTasto)
         Dim c As Integer
+        If mGameOver Then Exit Sub
         Select Case t
             Case TipoDiTasto.Sinistra
                 If Not mPausa Then
