@@ -69,8 +69,8 @@ Public Class partita
     End Property
 
     ''' <summary>
-    ''' Pausa toggles in any state; every other key is ignored while paused. After game over
-    ''' every key is ignored.
+    ''' Every key is ignored once the game is over. Until then Pausa toggles in any state, and
+    ''' every other key is ignored while paused.
     ''' </summary>
     Public Sub Tasto(ByVal t As TipoDiTasto)
         Dim c As Integer
