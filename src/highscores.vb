@@ -18,6 +18,11 @@ Imports System
         End Get
         Set(ByVal Value As Integer)
             mLimite = Value
+            ' New slots start at 0, like those made by the constructor.
+            Do While mPunteggi.Count < mLimite
+                mPunteggi.Add(0)
+                mGiocatori.Add("")
+            Loop
         End Set
     End Property
 

@@ -54,6 +54,9 @@ Public Class HighScoresTests
         Assert.True(hs.Aggiungi("Eva", 500))
         Assert.Equal({"500 - G5", "500 - Eva"}, {hs(6), hs(7)})
         Assert.False(New HighScores(10).Aggiungi("Zero", 0))
+        hs.limite = 12
+        Assert.True(hs.Aggiungi("Ugo", 150))
+        Assert.Equal({"150 - Ugo", "0 - "}, {hs(10), hs(11)})
     End Sub
 
     <Fact> Public Sub ScoresAreSavedOnCloseAndReadAtTheNextStart()
