@@ -187,7 +187,11 @@ Public Class frmTetris
         ' OpenOrCreate makes an empty file on the first run. With no data, the initial list of ten
         ' zero scores is kept.
         If fs.Length > 0 Then
-            objHS = CType(bf.Deserialize(fs), HighScores)
+            Try
+                objHS = CType(bf.Deserialize(fs), HighScores)
+            Catch ex As System.Runtime.Serialization.SerializationException
+                ' A damaged file, or a type that the binder refuses, also keeps the ten zero scores.
+            End Try
         End If
 
         fs.Close()
@@ -232,7 +236,7 @@ Public Class frmTetris
         Public Overrides Function BindToType(ByVal assemblyName As String, ByVal typeName As String) As Type
             ' Only these types are accepted: HighScores, its ArrayList fields, their Object()
             ' backing arrays, Integer scores and String names. A new field of any other type must
-            ' be added here, or loading will throw.
+            ' be added here, or the stored scores will not load.
             If typeName = GetType(HighScores).FullName Then Return GetType(HighScores)
             If typeName = GetType(ArrayList).FullName Then Return GetType(ArrayList)
             If typeName = GetType(Object()).FullName Then Return GetType(Object())
