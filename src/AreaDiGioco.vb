@@ -27,7 +27,7 @@ Public Class AreaDiGioco
     Public Sub Disegna(ByRef graph As Graphics)
         ' With 10 columns and 20 rows the frame is 200 x 400 pixels.
         graph.DrawRectangle( _
-                             New Pen(Color.Black), 20, 20, mColonne * 20, mRighe * 20 _
+                             Pens.Black, 20, 20, mColonne * 20, mRighe * 20 _
                          )
         Dim i As Integer, r As riga
         For i = 0 To mColRighe.Count - 1
@@ -93,7 +93,7 @@ Public Class AreaDiGioco
             moBloccoInGioco = moProssimoBlocco
         End If
 
-        rnd = New Random(DateTime.Now.Millisecond)
+        If rnd Is Nothing Then rnd = New Random(DateTime.Now.Millisecond)
         Select Case rnd.Next(1, 8)
             Case 1
                 moProssimoBlocco = New BloccoInGioco(TipoDiBlocco.Quadrato, 0)
@@ -134,9 +134,11 @@ Public Class AreaDiGioco
         Me.AggiornaAreaDiGioco()
 
         ' Repaints the top four rows, where the new piece appears, then the preview area.
+        mRegion.Dispose()
         mRegion = New Region(New Rectangle(20, 20, (mColonne + 1) * 20, 80))
         RaiseEvent Ridisegna(mRegion)
 
+        mRegion.Dispose()
         mRegion = New Region(New Rectangle(350, 220, 450, 320))
         RaiseEvent Ridisegna(mRegion)
     End Function
@@ -189,6 +191,7 @@ Public Class AreaDiGioco
         Me.AggiornaAreaDiGioco()
 
         ' The redraw area adds one cell of margin: 10 columns and 20 rows give 220 x 420 pixels.
+        mRegion.Dispose()
         mRegion = New Region(New Rectangle(20, 20, (mColonne + 1) * 20, (mRighe + 1) * 20))
         RaiseEvent Ridisegna(mRegion)
 
@@ -309,6 +312,7 @@ Public Class AreaDiGioco
         moBloccoInGioco.Rotazione = prossimaRotazione
         Me.AggiornaAreaDiGioco()
 
+        mRegion.Dispose()
         mRegion = New Region(New Rectangle(20, 20, (mColonne + 1) * 20, (mRighe + 1) * 20))
         RaiseEvent Ridisegna(mRegion)
     End Function
@@ -342,6 +346,7 @@ Public Class AreaDiGioco
                 ' RicalcolaCoordinateBlocchi.
                 mColRighe.Insert(0, New riga(mColonne, 1))
                 Me.RicalcolaCoordinateBlocchi()
+                mRegion.Dispose()
                 mRegion = New Region(New Rectangle(20, 20, (mColonne + 1) * 20, (mRighe + 1) * 20))
                 RaiseEvent Ridisegna(mRegion)
                 ' Next then lowers i to mRighe - 1, so the scan restarts from the bottom after the
