@@ -101,23 +101,23 @@ Public Class BloccoInGioco
 
                     ' New pens and a brush are made for each cell and disposed below, so no GDI
                     ' objects build up across repeated paints.
-                    Dim PenneDiVento As New Pen(Color.Black)
+                    Dim pnBlack As New Pen(Color.Black)
                     ' The top and left edges skip the corner pixels: top from xPos+1 to xPos+18,
                     ' left from yPos+1 to yPos+18. This leaves the square's corners rounded.
-                    graph.DrawLine(PenneDiVento, xPos + 1, yPos, xPos + 20 - 2, yPos)
-                    graph.DrawLine(PenneDiVento, xPos, yPos + 1, xPos, yPos + 20 - 2)
+                    graph.DrawLine(pnBlack, xPos + 1, yPos, xPos + 20 - 2, yPos)
+                    graph.DrawLine(pnBlack, xPos, yPos + 1, xPos, yPos + 20 - 2)
 
                     ' The right edge sits at xPos+19 and the bottom at yPos+19. Together with the
                     ' top and left edges this outlines a 20 x 20 square.
-                    graph.DrawLine(PenneDiVento, xPos + 20 - 1, yPos + 1, xPos + 20 - 1, yPos + 20 - 2)
-                    graph.DrawLine(PenneDiVento, xPos + 1, yPos + 20 - 1, xPos + 20 - 2, yPos + 20 - 1)
+                    graph.DrawLine(pnBlack, xPos + 20 - 1, yPos + 1, xPos + 20 - 1, yPos + 20 - 2)
+                    graph.DrawLine(pnBlack, xPos + 1, yPos + 20 - 1, xPos + 20 - 2, yPos + 20 - 1)
 
                     Dim pnWhite As New Pen(Color.White)
                     graph.DrawLine(pnWhite, xPos + 20 - 4, yPos + 4, xPos + 20 - 4, yPos + 20 - 5)
                     graph.DrawLine(pnWhite, xPos + 4, yPos + 20 - 4, xPos + 20 - 5, yPos + 20 - 4)
 
                     pnWhite.Dispose()
-                    PenneDiVento.Dispose()
+                    pnBlack.Dispose()
                     PennelloSkin.Dispose()
                 End If
             Next
