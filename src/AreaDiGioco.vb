@@ -148,9 +148,8 @@ Public Class AreaDiGioco
     ''' position.
     ''' </summary>
     Public Function ScorriBlocco(ByVal d As TipoDiScorrimento) As Integer
-        Dim cnt As Integer, count As Integer, vCurVal As Integer, hCurVal As Integer, vOffset As Integer, hOffset As Integer, errCode As Integer
+        Dim cnt As Integer, count As Integer, vCurVal As Integer, vOffset As Integer, hOffset As Integer, errCode As Integer
         vCurVal = moBloccoInGioco.Riga
-        hCurVal = moBloccoInGioco.Colonna
         vOffset = 0
         hOffset = 0
         Select Case d
@@ -281,9 +280,8 @@ Public Class AreaDiGioco
     ''' to 3 leads to rotation 0.
     ''' </summary>
     Public Function RuotaBlocco() As Integer
-        Dim i As Integer, count As Integer, vCurVal As Integer, hCurVal As Integer, prossimaRotazione As Integer
+        Dim i As Integer, count As Integer, vCurVal As Integer, prossimaRotazione As Integer
         vCurVal = moBloccoInGioco.Riga
-        hCurVal = moBloccoInGioco.Colonna
         Select Case moBloccoInGioco.Rotazione
             Case 0
                 prossimaRotazione = 1
